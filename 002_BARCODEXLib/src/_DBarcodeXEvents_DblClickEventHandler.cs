@@ -1,0 +1,10 @@
+using System.Runtime.InteropServices;
+
+namespace BARCODEXLib
+{
+	/// <summary>
+	/// Takes no arguments, matching _DBarcodeXEvents.DblClick as forwarded by the sink helper.
+	/// </summary>
+	[ComVisible(false)]
+	public delegate void _DBarcodeXEvents_DblClickEventHandler();
+}
