@@ -14,6 +14,52 @@ namespace BARCODEXLib
 	[ComImport]
 	public partial class BarcodeXClass : _DBarcodeX, BarcodeX, _DBarcodeXEvents_Event
 	{
+		[DispId(1)]
+		public virtual extern string Caption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+
+		[DispId(2)]
+		public virtual extern int BarcodeType { get; set; }
+
+		[DispId(3)]
+		public virtual extern bool ShowText { get; set; }
+
+		[DispId(4)]
+		public virtual extern int Flags { get; set; }
+
+		[DispId(5)]
+		public virtual extern int Orientation { get; set; }
+
+		[DispId(6)]
+		public virtual extern object Picture { [return: MarshalAs(UnmanagedType.IDispatch)] get; }
+
+		/// <summary>
+		/// The members of _DBarcodeXEvents_Event; the runtime carries them out through
+		/// _DBarcodeXEvents_EventProvider.
+		/// </summary>
+		public virtual extern void add_MouseDown(_DBarcodeXEvents_MouseDownEventHandler handler);
+
+		public virtual extern void remove_MouseDown(_DBarcodeXEvents_MouseDownEventHandler handler);
+
+		public virtual extern void add_MouseMove(_DBarcodeXEvents_MouseMoveEventHandler handler);
+
+		public virtual extern void remove_MouseMove(_DBarcodeXEvents_MouseMoveEventHandler handler);
+
+		public virtual extern void add_MouseUp(_DBarcodeXEvents_MouseUpEventHandler handler);
+
+		public virtual extern void remove_MouseUp(_DBarcodeXEvents_MouseUpEventHandler handler);
+
+		public virtual extern void add_Resize(_DBarcodeXEvents_ResizeEventHandler handler);
+
+		public virtual extern void remove_Resize(_DBarcodeXEvents_ResizeEventHandler handler);
+
+		public virtual extern void add_Click(_DBarcodeXEvents_ClickEventHandler handler);
+
+		public virtual extern void remove_Click(_DBarcodeXEvents_ClickEventHandler handler);
+
+		public virtual extern void add_DblClick(_DBarcodeXEvents_DblClickEventHandler handler);
+
+		public virtual extern void remove_DblClick(_DBarcodeXEvents_DblClickEventHandler handler);
+
 		/// <summary>
 		/// PreserveSig keeps the declared signature, so this int is the component's own result and
 		/// a failure comes back as a value, not an exception; callers must check it.

@@ -16,6 +16,36 @@ namespace BARCODEXLib
 	[DefaultMember("_Caption")]
 	public interface _DBarcodeX
 	{
+		[DispId(1)]
+		string Caption { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+
+		/// <summary>
+		/// The symbology number, in the order of the sample's type list.
+		/// </summary>
+		[DispId(2)]
+		int BarcodeType { get; set; }
+
+		[DispId(3)]
+		bool ShowText { get; set; }
+
+		/// <summary>
+		/// A combination of bcxOptions bits.
+		/// </summary>
+		[DispId(4)]
+		int Flags { get; set; }
+
+		/// <summary>
+		/// The turn of the drawing in tenths of a degree: 0, 900, 1800 or 2700.
+		/// </summary>
+		[DispId(5)]
+		int Orientation { get; set; }
+
+		/// <summary>
+		/// The picture of what the control shows.
+		/// </summary>
+		[DispId(6)]
+		object Picture { [return: MarshalAs(UnmanagedType.IDispatch)] get; }
+
 		/// <summary>
 		/// With PreserveSig the int is returned as is, so callers check it instead of catching
 		/// exceptions.
