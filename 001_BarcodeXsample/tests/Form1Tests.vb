@@ -16,12 +16,132 @@ Public Class Form1Tests
         Return If(result Is Nothing, Nothing, result.Text)
     End Function
 
+    ' One row of the picture, "1" where there is ink.
+    Private Function Row(picture As Bitmap, y As Integer) As String
+        Return String.Concat(Enumerable.Range(0, picture.Width).Select(Function(x) If(picture.GetPixel(x, y).R < 128, "1", "0")))
+    End Function
+
+    ' How many rows are drawn like the top row: the bars of a 1D code, without the readable line.
+    Private Function BarRows(picture As Bitmap) As Integer
+        Dim top = Row(picture, 0)
+        Return Enumerable.Range(0, picture.Height).Count(Function(y) Row(picture, y) = top)
+    End Function
+
     <Fact>
     Public Sub StartDrawsEan13Of012345678()
         Using form = Started()
             Assert.Equal("VB.NET BarcodeX sample", form.Text)
             Assert.Equal(0, form.AxBarcodeX1.Orientation)
             Assert.Equal("0000123456784", Decoded(form.AxBarcodeX1.Picture, BarcodeFormat.EAN_13))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TypingACaptionRedrawsTheBarcode()
+        Using form = Started()
+            form.bartext.Text = "5901234123457"
+            Assert.Equal("5901234123457", Decoded(form.AxBarcodeX1.Picture, BarcodeFormat.EAN_13))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ACaptionTheTypeCannotTakeIsIgnoredAndTypingGoesOn()
+        Using form = Started()
+            form.bartext.Text = "abc"
+            Assert.Equal("abc", form.bartext.Text)
+            Assert.Equal("012345678", form.AxBarcodeX1.Caption)
+            Assert.Equal("0000123456784", Decoded(form.AxBarcodeX1.Picture, BarcodeFormat.EAN_13))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheListIndexIsTheTypeThatIsDrawn()
+        Using form = Started()
+            form.bartype.SelectedIndex = 8
+            form.bartext.Text = "Hello"
+            Assert.Equal(8, form.AxBarcodeX1.BarcodeType)
+            Assert.Equal("Hello", Decoded(form.AxBarcodeX1.Picture, BarcodeFormat.CODE_128))
+            form.bartype.SelectedIndex = 30
+            Assert.Equal("Hello", Decoded(form.AxBarcodeX1.Picture, BarcodeFormat.DATA_MATRIX))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FixedLengthTypesFillTheirDigitsWithLeadingZeros()
+        Using form = Started()
+            form.bartext.Text = "12345"
+            form.bartype.SelectedIndex = 1
+            Assert.Equal("00123457", Decoded(form.AxBarcodeX1.Picture, BarcodeFormat.EAN_8))
+            form.bartype.SelectedIndex = 17
+            Assert.Equal("012345", Decoded(form.AxBarcodeX1.Picture, BarcodeFormat.ITF))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TypesWithoutAWriterAndCaptionsTheTypeCannotTakeDrawTheCaptionAlone()
+        Using form = Started()
+            For Each change As Action In {Sub() form.bartype.SelectedIndex = 2, Sub() form.bartext.Text = "Hello", Sub() form.bartype.SelectedIndex = 0}
+                change()
+                Dim picture As Bitmap = form.AxBarcodeX1.Picture
+                Assert.DoesNotContain("1", Row(picture, 0))
+                Assert.Contains(Enumerable.Range(0, picture.Height), Function(y) Row(picture, y).Contains("1"))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rotation90TurnsTheBarcodeAQuarter()
+        Using form = Started()
+            form.rot.SelectedIndex = 1
+            Assert.Equal(900, form.AxBarcodeX1.Orientation)
+            ' Turned back a quarter clockwise, the bars stand upright from the top again.
+            Dim picture As Bitmap = form.AxBarcodeX1.Picture
+            picture.RotateFlip(RotateFlipType.Rotate90FlipNone)
+            Assert.True(BarRows(picture) > picture.Height \ 2)
+            Assert.Equal("0000123456784", Decoded(picture, BarcodeFormat.EAN_13))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rotation180PutsTheReadableLineOnTop()
+        Using form = Started()
+            form.rot.SelectedIndex = 2
+            Dim picture As Bitmap = form.AxBarcodeX1.Picture
+            Dim bars = Row(picture, picture.Height \ 2)
+            Assert.Equal(bars, Row(picture, picture.Height - 1))
+            Assert.NotEqual(bars, Row(picture, 0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShowReadableShowsOrHidesTheReadableLine()
+        Using form = Started()
+            Assert.True(form.CheckBox1.Checked)
+            Dim picture As Bitmap = form.AxBarcodeX1.Picture
+            Assert.True(BarRows(picture) < picture.Height)
+            form.CheckBox1.Checked = False
+            Assert.Equal(picture.Height, BarRows(form.AxBarcodeX1.Picture))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FitBarcodeStretchesTheBarcodeOverTheControl()
+        Using form = Started()
+            Assert.False(form.CheckBox2.Checked)
+            Assert.StartsWith("0", Row(form.AxBarcodeX1.Picture, 0))
+            form.CheckBox2.Checked = True
+            Assert.Equal(BARCODEXLib.bcxOptions.bcxFitBarcode, CType(form.AxBarcodeX1.Flags, BARCODEXLib.bcxOptions))
+            Assert.StartsWith("1", Row(form.AxBarcodeX1.Picture, 0))
+            Assert.EndsWith("1", Row(form.AxBarcodeX1.Picture, 0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheFontSetsTheReadableLine()
+        Using form = Started()
+            Dim small = BarRows(form.AxBarcodeX1.Picture)
+            form.AxBarcodeX1.Font = New Font(form.AxBarcodeX1.Font.FontFamily, 30)
+            Assert.True(BarRows(form.AxBarcodeX1.Picture) < small - 20)
         End Using
     End Sub
 End Class
