@@ -1,3 +1,6 @@
+Imports System.Drawing.Printing
+Imports System.Reflection
+
 Public Class Form1Tests
     ' Opens Form1 as the program does; its Load pushes the first caption, type and rotation.
     Private Function Started() As Form1
@@ -142,6 +145,77 @@ Public Class Form1Tests
             Dim small = BarRows(form.AxBarcodeX1.Picture)
             form.AxBarcodeX1.Font = New Font(form.AxBarcodeX1.Font.FontFamily, 30)
             Assert.True(BarRows(form.AxBarcodeX1.Picture) < small - 20)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopyPutsTheBarcodeOnTheClipboard()
+        Using form = Started()
+            ' Mono's clipboard keeps the image but hands it out neither to this process nor to others.
+            Clipboard.Clear()
+            form.Button1.PerformClick()
+            Assert.True(Clipboard.ContainsImage())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsWritesBmpPngAndEmfFiles()
+        Using form = Started()
+            Dim ax = form.AxBarcodeX1
+            Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+            ax.CreateBMP(IO.Path.Combine(folder, "x.bmp"), ax.Width, ax.Height)
+            ax.CreatePNG(IO.Path.Combine(folder, "x.png"), ax.Width, ax.Height)
+            ax.CreateEMF(IO.Path.Combine(folder, "x.emf"))
+            For Each name In {"x.bmp", "x.png"}
+                Using picture = Image.FromFile(IO.Path.Combine(folder, name))
+                    Assert.Equal("0000123456784", Decoded(picture, BarcodeFormat.EAN_13))
+                End Using
+            Next
+            ' The header record with its " EMF" signature and the file's size, then the picture as
+            ' EMR_STRETCHDIBITS (81) at the control's size, then EMR_EOF (14) last.
+            Dim emf = IO.File.ReadAllBytes(IO.Path.Combine(folder, "x.emf"))
+            Assert.Equal(1, BitConverter.ToInt32(emf, 0))
+            Assert.Equal(&H464D4520, BitConverter.ToInt32(emf, 40))
+            Assert.Equal(emf.Length, BitConverter.ToInt32(emf, 48))
+            Assert.Equal(81, BitConverter.ToInt32(emf, 88))
+            Assert.Equal({ax.Width, ax.Height}, {BitConverter.ToInt32(emf, 88 + 72), BitConverter.ToInt32(emf, 88 + 76)})
+            Assert.Equal(14, BitConverter.ToInt32(emf, emf.Length - 20))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintDrawsThePictureAndTheSampleText()
+        Using form = Started(), page As New Bitmap(850, 1100)
+            Dim args As PrintPageEventArgs
+            Using g = Graphics.FromImage(page)
+                g.Clear(Color.White)
+                args = New PrintPageEventArgs(g, New Rectangle(100, 100, 650, 900), New Rectangle(0, 0, 850, 1100), Nothing)
+                GetType(Form1).GetMethod("pd_PrintPage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {form, args})
+            End Using
+            Assert.Equal("0000123456784", Decoded(page, BarcodeFormat.EAN_13))
+            Assert.Contains("1", Row(page, 510).Substring(100, 200))
+            Assert.False(args.HasMorePages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DotsButtonAndDoubleClickOpenThePropertiesDialog()
+        Using form = Started(), closer As New Timer With {.Interval = 300}
+            Dim ocx = form.AxBarcodeX1.Controls(0)
+            Dim shown As New List(Of Object)
+            AddHandler closer.Tick,
+                Sub()
+                    For Each dialog In Application.OpenForms.Cast(Of Form)().ToArray()
+                        For Each grid In dialog.Controls.OfType(Of PropertyGrid)()
+                            shown.Add(grid.SelectedObject)
+                            dialog.Close()
+                        Next
+                    Next
+                End Sub
+            closer.Start()
+            form.Button4.PerformClick()
+            GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ocx, {EventArgs.Empty})
+            Assert.Equal({ocx, ocx}, shown)
         End Using
     End Sub
 End Class
