@@ -83,8 +83,10 @@ Public Class Form1Tests
     <Fact>
     Public Sub TypesWithoutAWriterAndCaptionsTheTypeCannotTakeDrawTheCaptionAlone()
         Using form = Started()
-            For Each change As Action In {Sub() form.bartype.SelectedIndex = 2, Sub() form.bartext.Text = "Hello", Sub() form.bartype.SelectedIndex = 0}
-                change()
+            form.bartype.SelectedIndex = 2
+            form.bartext.Text = "Hello"
+            For Each type In {2, 0}
+                form.bartype.SelectedIndex = type
                 Dim picture As Bitmap = form.AxBarcodeX1.Picture
                 Assert.DoesNotContain("1", Row(picture, 0))
                 Assert.Contains(Enumerable.Range(0, picture.Height), Function(y) Row(picture, y).Contains("1"))
