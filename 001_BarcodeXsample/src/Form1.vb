@@ -36,6 +36,8 @@ Partial Public Class Form1
         ev.Graphics.DrawString("BarcodeX sample text", printFont, Brushes.Black, leftMargin, 500, strFormat)
 
         ev.HasMorePages = False
+        printFont.Dispose()
+        strFormat.Dispose()
 
     End Sub
 
@@ -43,6 +45,7 @@ Partial Public Class Form1
         Dim pd As New System.Drawing.Printing.PrintDocument
         AddHandler pd.PrintPage, AddressOf pd_PrintPage
         pd.Print()
+        pd.Dispose()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -55,15 +58,15 @@ Partial Public Class Form1
         SaveFileDialog1.Title = "Save barcode image as..."
         SaveFileDialog1.AddExtension = True
         If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
-            ' The match is case-sensitive, and a name ending in none of these suffixes writes no
+            ' The match ignores case, and a name ending in none of these suffixes writes no
             ' file.
-            If SaveFileDialog1.FileName.EndsWith("bmp") Then
+            If SaveFileDialog1.FileName.EndsWith("bmp", StringComparison.OrdinalIgnoreCase) Then
                 AxBarcodeX1.CreateBMP(SaveFileDialog1.FileName, AxBarcodeX1.Width, AxBarcodeX1.Height)
             End If
-            If SaveFileDialog1.FileName.EndsWith("emf") Then
+            If SaveFileDialog1.FileName.EndsWith("emf", StringComparison.OrdinalIgnoreCase) Then
                 AxBarcodeX1.CreateEMF(SaveFileDialog1.FileName)
             End If
-            If SaveFileDialog1.FileName.EndsWith("png") Then
+            If SaveFileDialog1.FileName.EndsWith("png", StringComparison.OrdinalIgnoreCase) Then
                 AxBarcodeX1.CreatePNG(SaveFileDialog1.FileName, AxBarcodeX1.Width, AxBarcodeX1.Height)
             End If
         End If
