@@ -25,8 +25,8 @@ namespace BARCODEXLib
 		/// </summary>
 		private void Init()
 		{
-			IConnectionPoint a = null;
-			Guid b = new Guid(new byte[]
+			IConnectionPoint connectionPoint = null;
+			Guid eventsInterfaceId = new Guid(new byte[]
 			{
 				70,
 				84,
@@ -46,8 +46,8 @@ namespace BARCODEXLib
 				1
 			});
 			// If this throws, m_ConnectionPoint stays null and the next add_ runs Init again.
-			m_ConnectionPointContainer.FindConnectionPoint(ref b, out a);
-			m_ConnectionPoint = a;
+			m_ConnectionPointContainer.FindConnectionPoint(ref eventsInterfaceId, out connectionPoint);
+			m_ConnectionPoint = connectionPoint;
 			// A fresh list is made here because the last remove_ sets it to null.
 			m_aEventSinkHelpers = new ArrayList();
 		}
@@ -56,7 +56,7 @@ namespace BARCODEXLib
 		/// Every call advises a new helper, so adding the same handler twice makes it run twice for
 		/// each event.
 		/// </summary>
-		public void add_MouseDown(_DBarcodeXEvents_MouseDownEventHandler a)
+		public void add_MouseDown(_DBarcodeXEvents_MouseDownEventHandler handler)
 		{
 			// All six events share one connection point and one list, so every add_ and remove_
 			// locks on this same object.
@@ -73,7 +73,7 @@ namespace BARCODEXLib
 				// leaves the list unchanged.
 				m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
 				sinkHelper.m_dwCookie = pdwCookie;
-				sinkHelper.m_MouseDownDelegate = a;
+				sinkHelper.m_MouseDownDelegate = handler;
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 			finally
@@ -83,10 +83,10 @@ namespace BARCODEXLib
 		}
 
 		/// <summary>
-		/// Removes at most one helper: the first whose MouseDown delegate equals a. An unknown
+		/// Removes at most one helper: the first whose MouseDown delegate equals handler. An unknown
 		/// handler, or a null list, changes nothing.
 		/// </summary>
-		public void remove_MouseDown(_DBarcodeXEvents_MouseDownEventHandler a)
+		public void remove_MouseDown(_DBarcodeXEvents_MouseDownEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -102,7 +102,7 @@ namespace BARCODEXLib
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
 							// The null check skips helpers made for other events. Equals matches
 							// delegates with the same target and method.
-							if (sinkHelper.m_MouseDownDelegate != null && (sinkHelper.m_MouseDownDelegate.Equals(a) ? 1 : 0) != 0)
+							if (sinkHelper.m_MouseDownDelegate != null && (sinkHelper.m_MouseDownDelegate.Equals(handler) ? 1 : 0) != 0)
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -136,7 +136,7 @@ namespace BARCODEXLib
 		/// <summary>
 		/// Same steps as add_MouseDown, storing the delegate in m_MouseMoveDelegate.
 		/// </summary>
-		public void add_MouseMove(_DBarcodeXEvents_MouseMoveEventHandler a)
+		public void add_MouseMove(_DBarcodeXEvents_MouseMoveEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -149,7 +149,7 @@ namespace BARCODEXLib
 				int pdwCookie = 0;
 				m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
 				sinkHelper.m_dwCookie = pdwCookie;
-				sinkHelper.m_MouseMoveDelegate = a;
+				sinkHelper.m_MouseMoveDelegate = handler;
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 			finally
@@ -161,7 +161,7 @@ namespace BARCODEXLib
 		/// <summary>
 		/// Same steps as remove_MouseDown, matching on m_MouseMoveDelegate.
 		/// </summary>
-		public void remove_MouseMove(_DBarcodeXEvents_MouseMoveEventHandler a)
+		public void remove_MouseMove(_DBarcodeXEvents_MouseMoveEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -175,7 +175,7 @@ namespace BARCODEXLib
 						do
 						{
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
-							if (sinkHelper.m_MouseMoveDelegate != null && (sinkHelper.m_MouseMoveDelegate.Equals(a) ? 1 : 0) != 0)
+							if (sinkHelper.m_MouseMoveDelegate != null && (sinkHelper.m_MouseMoveDelegate.Equals(handler) ? 1 : 0) != 0)
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -206,7 +206,7 @@ namespace BARCODEXLib
 		/// <summary>
 		/// Same steps as add_MouseDown, storing the delegate in m_MouseUpDelegate.
 		/// </summary>
-		public void add_MouseUp(_DBarcodeXEvents_MouseUpEventHandler a)
+		public void add_MouseUp(_DBarcodeXEvents_MouseUpEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -219,7 +219,7 @@ namespace BARCODEXLib
 				int pdwCookie = 0;
 				m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
 				sinkHelper.m_dwCookie = pdwCookie;
-				sinkHelper.m_MouseUpDelegate = a;
+				sinkHelper.m_MouseUpDelegate = handler;
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 			finally
@@ -231,7 +231,7 @@ namespace BARCODEXLib
 		/// <summary>
 		/// Same steps as remove_MouseDown, matching on m_MouseUpDelegate.
 		/// </summary>
-		public void remove_MouseUp(_DBarcodeXEvents_MouseUpEventHandler a)
+		public void remove_MouseUp(_DBarcodeXEvents_MouseUpEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -245,7 +245,7 @@ namespace BARCODEXLib
 						do
 						{
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
-							if (sinkHelper.m_MouseUpDelegate != null && (sinkHelper.m_MouseUpDelegate.Equals(a) ? 1 : 0) != 0)
+							if (sinkHelper.m_MouseUpDelegate != null && (sinkHelper.m_MouseUpDelegate.Equals(handler) ? 1 : 0) != 0)
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -276,7 +276,7 @@ namespace BARCODEXLib
 		/// <summary>
 		/// Same steps as add_MouseDown, storing the delegate in m_ResizeDelegate.
 		/// </summary>
-		public void add_Resize(_DBarcodeXEvents_ResizeEventHandler a)
+		public void add_Resize(_DBarcodeXEvents_ResizeEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -289,7 +289,7 @@ namespace BARCODEXLib
 				int pdwCookie = 0;
 				m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
 				sinkHelper.m_dwCookie = pdwCookie;
-				sinkHelper.m_ResizeDelegate = a;
+				sinkHelper.m_ResizeDelegate = handler;
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 			finally
@@ -301,7 +301,7 @@ namespace BARCODEXLib
 		/// <summary>
 		/// Same steps as remove_MouseDown, matching on m_ResizeDelegate.
 		/// </summary>
-		public void remove_Resize(_DBarcodeXEvents_ResizeEventHandler a)
+		public void remove_Resize(_DBarcodeXEvents_ResizeEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -315,7 +315,7 @@ namespace BARCODEXLib
 						do
 						{
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
-							if (sinkHelper.m_ResizeDelegate != null && (sinkHelper.m_ResizeDelegate.Equals(a) ? 1 : 0) != 0)
+							if (sinkHelper.m_ResizeDelegate != null && (sinkHelper.m_ResizeDelegate.Equals(handler) ? 1 : 0) != 0)
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -346,7 +346,7 @@ namespace BARCODEXLib
 		/// <summary>
 		/// Same steps as add_MouseDown, storing the delegate in m_ClickDelegate.
 		/// </summary>
-		public void add_Click(_DBarcodeXEvents_ClickEventHandler a)
+		public void add_Click(_DBarcodeXEvents_ClickEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -359,7 +359,7 @@ namespace BARCODEXLib
 				int pdwCookie = 0;
 				m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
 				sinkHelper.m_dwCookie = pdwCookie;
-				sinkHelper.m_ClickDelegate = a;
+				sinkHelper.m_ClickDelegate = handler;
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 			finally
@@ -371,7 +371,7 @@ namespace BARCODEXLib
 		/// <summary>
 		/// Same steps as remove_MouseDown, matching on m_ClickDelegate.
 		/// </summary>
-		public void remove_Click(_DBarcodeXEvents_ClickEventHandler a)
+		public void remove_Click(_DBarcodeXEvents_ClickEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -385,7 +385,7 @@ namespace BARCODEXLib
 						do
 						{
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
-							if (sinkHelper.m_ClickDelegate != null && (sinkHelper.m_ClickDelegate.Equals(a) ? 1 : 0) != 0)
+							if (sinkHelper.m_ClickDelegate != null && (sinkHelper.m_ClickDelegate.Equals(handler) ? 1 : 0) != 0)
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -416,7 +416,7 @@ namespace BARCODEXLib
 		/// <summary>
 		/// Same steps as add_MouseDown, storing the delegate in m_DblClickDelegate.
 		/// </summary>
-		public void add_DblClick(_DBarcodeXEvents_DblClickEventHandler a)
+		public void add_DblClick(_DBarcodeXEvents_DblClickEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -429,7 +429,7 @@ namespace BARCODEXLib
 				int pdwCookie = 0;
 				m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
 				sinkHelper.m_dwCookie = pdwCookie;
-				sinkHelper.m_DblClickDelegate = a;
+				sinkHelper.m_DblClickDelegate = handler;
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 			finally
@@ -441,7 +441,7 @@ namespace BARCODEXLib
 		/// <summary>
 		/// Same steps as remove_MouseDown, matching on m_DblClickDelegate.
 		/// </summary>
-		public void remove_DblClick(_DBarcodeXEvents_DblClickEventHandler a)
+		public void remove_DblClick(_DBarcodeXEvents_DblClickEventHandler handler)
 		{
 			Monitor.Enter(this);
 			try
@@ -455,7 +455,7 @@ namespace BARCODEXLib
 						do
 						{
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
-							if (sinkHelper.m_DblClickDelegate != null && (sinkHelper.m_DblClickDelegate.Equals(a) ? 1 : 0) != 0)
+							if (sinkHelper.m_DblClickDelegate != null && (sinkHelper.m_DblClickDelegate.Equals(handler) ? 1 : 0) != 0)
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -484,12 +484,12 @@ namespace BARCODEXLib
 		}
 
 		/// <summary>
-		/// The cast throws InvalidCastException if a is not a connection point container. Nothing
+		/// The cast throws InvalidCastException if source is not a connection point container. Nothing
 		/// is advised until the first add_.
 		/// </summary>
-		public _DBarcodeXEvents_EventProvider(object a)
+		public _DBarcodeXEvents_EventProvider(object source)
 		{
-			m_ConnectionPointContainer = (IConnectionPointContainer)a;
+			m_ConnectionPointContainer = (IConnectionPointContainer)source;
 		}
 
 		public void Dispose()
