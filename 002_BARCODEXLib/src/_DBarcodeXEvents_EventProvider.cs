@@ -102,7 +102,7 @@ namespace BARCODEXLib
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
 							// The null check skips helpers made for other events. Equals matches
 							// delegates with the same target and method.
-							if (sinkHelper.m_MouseDownDelegate != null && (sinkHelper.m_MouseDownDelegate.Equals(handler) ? 1 : 0) != 0)
+							if (sinkHelper.m_MouseDownDelegate != null && sinkHelper.m_MouseDownDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -114,7 +114,6 @@ namespace BARCODEXLib
 									Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
-									break;
 								}
 								break;
 							}
@@ -175,7 +174,7 @@ namespace BARCODEXLib
 						do
 						{
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
-							if (sinkHelper.m_MouseMoveDelegate != null && (sinkHelper.m_MouseMoveDelegate.Equals(handler) ? 1 : 0) != 0)
+							if (sinkHelper.m_MouseMoveDelegate != null && sinkHelper.m_MouseMoveDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -184,7 +183,6 @@ namespace BARCODEXLib
 									Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
-									break;
 								}
 								break;
 							}
@@ -245,7 +243,7 @@ namespace BARCODEXLib
 						do
 						{
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
-							if (sinkHelper.m_MouseUpDelegate != null && (sinkHelper.m_MouseUpDelegate.Equals(handler) ? 1 : 0) != 0)
+							if (sinkHelper.m_MouseUpDelegate != null && sinkHelper.m_MouseUpDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -254,7 +252,6 @@ namespace BARCODEXLib
 									Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
-									break;
 								}
 								break;
 							}
@@ -315,7 +312,7 @@ namespace BARCODEXLib
 						do
 						{
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
-							if (sinkHelper.m_ResizeDelegate != null && (sinkHelper.m_ResizeDelegate.Equals(handler) ? 1 : 0) != 0)
+							if (sinkHelper.m_ResizeDelegate != null && sinkHelper.m_ResizeDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -324,7 +321,6 @@ namespace BARCODEXLib
 									Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
-									break;
 								}
 								break;
 							}
@@ -385,7 +381,7 @@ namespace BARCODEXLib
 						do
 						{
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
-							if (sinkHelper.m_ClickDelegate != null && (sinkHelper.m_ClickDelegate.Equals(handler) ? 1 : 0) != 0)
+							if (sinkHelper.m_ClickDelegate != null && sinkHelper.m_ClickDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -394,7 +390,6 @@ namespace BARCODEXLib
 									Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
-									break;
 								}
 								break;
 							}
@@ -455,7 +450,7 @@ namespace BARCODEXLib
 						do
 						{
 							_DBarcodeXEvents_SinkHelper sinkHelper = (_DBarcodeXEvents_SinkHelper)m_aEventSinkHelpers[i];
-							if (sinkHelper.m_DblClickDelegate != null && (sinkHelper.m_DblClickDelegate.Equals(handler) ? 1 : 0) != 0)
+							if (sinkHelper.m_DblClickDelegate != null && sinkHelper.m_DblClickDelegate.Equals(handler))
 							{
 								m_aEventSinkHelpers.RemoveAt(i);
 								m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -464,7 +459,6 @@ namespace BARCODEXLib
 									Marshal.ReleaseComObject(m_ConnectionPoint);
 									m_ConnectionPoint = null;
 									m_aEventSinkHelpers = null;
-									break;
 								}
 								break;
 							}

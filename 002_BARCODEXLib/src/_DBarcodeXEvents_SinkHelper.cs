@@ -36,7 +36,6 @@ namespace BARCODEXLib
 			if (m_MouseDownDelegate != null)
 			{
 				m_MouseDownDelegate(Button, Shift, x, y);
-				return;
 			}
 		}
 
@@ -45,7 +44,6 @@ namespace BARCODEXLib
 			if (m_MouseMoveDelegate != null)
 			{
 				m_MouseMoveDelegate(Button, Shift, x, y);
-				return;
 			}
 		}
 
@@ -54,7 +52,6 @@ namespace BARCODEXLib
 			if (m_MouseUpDelegate != null)
 			{
 				m_MouseUpDelegate(Button, Shift, x, y);
-				return;
 			}
 		}
 
@@ -63,7 +60,6 @@ namespace BARCODEXLib
 			if (m_ResizeDelegate != null)
 			{
 				m_ResizeDelegate();
-				return;
 			}
 		}
 
@@ -72,7 +68,6 @@ namespace BARCODEXLib
 			if (m_ClickDelegate != null)
 			{
 				m_ClickDelegate();
-				return;
 			}
 		}
 
@@ -81,7 +76,6 @@ namespace BARCODEXLib
 			if (m_DblClickDelegate != null)
 			{
 				m_DblClickDelegate();
-				return;
 			}
 		}
 
