@@ -26,25 +26,7 @@ namespace BARCODEXLib
 		private void Init()
 		{
 			IConnectionPoint connectionPoint = null;
-			Guid eventsInterfaceId = new Guid(new byte[]
-			{
-				70,
-				84,
-				81,
-				142,
-				223,
-				134,
-				211,
-				17,
-				166,
-				48,
-				68,
-				69,
-				83,
-				84,
-				0,
-				1
-			});
+			Guid eventsInterfaceId = typeof(_DBarcodeXEvents).GUID;
 			// If this throws, m_ConnectionPoint stays null and the next add_ runs Init again.
 			m_ConnectionPointContainer.FindConnectionPoint(ref eventsInterfaceId, out connectionPoint);
 			m_ConnectionPoint = connectionPoint;
