@@ -19,7 +19,7 @@ namespace BARCODEXLib
 		/// </summary>
 		[DispId(1)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
-		public virtual extern void CreateBMP([MarshalAs(UnmanagedType.BStr)] string Filename, int Type, [MarshalAs(UnmanagedType.BStr)] string Caption, int ShowText, int Widht, int Height, int Flags, [MarshalAs(UnmanagedType.BStr)] string FontName, int FontSize, int BackColor, int ForeColor);
+		public virtual extern void CreateBMP([MarshalAs(UnmanagedType.BStr)] string Filename, int Type, [MarshalAs(UnmanagedType.BStr)] string Caption, int ShowText, int Width, int Height, int Flags, [MarshalAs(UnmanagedType.BStr)] string FontName, int FontSize, int BackColor, int ForeColor);
 
 		[DispId(2)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
